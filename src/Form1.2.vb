@@ -112,8 +112,9 @@ Partial Public Class Form1
     Public Sub LoadROM(nes_file_name As String)
         ' Charge une ROM "nes_file" dans la mémoire émulée
         If (NESMOD.NES_CPU_State = NESMOD.CPUState.Running) Or (NESMOD.NES_CPU_State = NESMOD.CPUState.Paused) Then
-            ' Execution is stopped before the emulated memory arrays are replaced below.
-            NESMOD.NES_CPU_State = NESMOD.CPUState.Stopped
+            ' Execution is stopped, and its save RAM written, before the emulated memory arrays are
+            ' replaced below.
+            StopEmulation()
         End If
 
         ' Update le MRU
@@ -320,6 +321,7 @@ Partial Public Class Form1
 
             ' These menus are enabled only on a successful load. Every early exit above leaves
             ' them as they were.
+            NESROMInfo.IsLoaded = True
             mnuFermerROM.Enabled = True
             mnuInfoROM.Enabled = True
             mnuEmulation.Enabled = True

@@ -1,8 +1,9 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub X8menusize_Click(sender As Object, e As EventArgs) Handles X8menusize.Click
-        size_factor = 8
+    Private Sub X8menusize_Click(sender As Object, e As EventArgs) Handles X8menusize.Click, X1ToolStripMenuItem.Click, X2ToolStripMenuItem.Click, X3ToolStripMenuItem.Click, X4ToolStripMenuItem.Click
+        ' The factor is the number after "× " in the clicked item's caption: "× 8 (4K)" gives 8.
+        size_factor = Val(Mid(sender.Text, 3))
 
         ' Exactly one size item stays checked, so every other one, full screen included, is
         ' cleared.
@@ -10,9 +11,10 @@ Partial Public Class Form1
         X2ToolStripMenuItem.Checked = False
         X3ToolStripMenuItem.Checked = False
         X4ToolStripMenuItem.Checked = False
-        X8menusize.Checked = True
+        X8menusize.Checked = False
         X16mnusize.Checked = False
         mnuFullscreen.Checked = False
+        sender.Checked = True
 
         ' Undo any full-screen state: fixed border, normal window, not topmost, menu restored,
         ' before the screen is resized.
@@ -22,6 +24,8 @@ Partial Public Class Form1
         Me.MainMenuStrip = MenuStrip1
         Me.BringToFront()
 
+        MenuStrip1.Show()
+        ToolStrip1.Visible = mnuDisplayToolbar.Checked
         StatusStrip1.Show()
         ' The screen sits below the menu strip and, when visible, the tool strip; IIf evaluates
         ' both branches and returns Object, which is converted to Integer for the addition.
@@ -29,6 +33,7 @@ Partial Public Class Form1
 
         ' At factor 8 the screen is 256*8 by 240*8, that is 2048 by 1920 pixels.
         p.Size = New Size(defSizeW * size_factor, defSizeH * size_factor)
+        Me.ClientSize = New Size(p.Width, p.Bottom + StatusStrip1.Height)
         ' Centring comes after the window state and screen size are set, so it works from the
         ' final layout.
         Me.CenterToScreen()
@@ -56,6 +61,8 @@ Partial Public Class Form1
         Me.MainMenuStrip = MenuStrip1
         Me.BringToFront()
 
+        MenuStrip1.Show()
+        ToolStrip1.Visible = mnuDisplayToolbar.Checked
         StatusStrip1.Show()
         ' The screen sits below the menu strip and, when visible, the tool strip; IIf evaluates
         ' both branches and returns Object, which is converted to Integer for the addition.
@@ -63,6 +70,7 @@ Partial Public Class Form1
 
         ' At factor 16 the screen is 256*16 by 240*16, that is 4096 by 3840 pixels.
         p.Size = New Size(defSizeW * size_factor, defSizeH * size_factor)
+        Me.ClientSize = New Size(p.Width, p.Bottom + StatusStrip1.Height)
         ' Centring comes after the window state and screen size are set, so it works from the
         ' final layout.
         Me.CenterToScreen()

@@ -2,40 +2,12 @@
 ' 20×20 bitmap until the real images are added.
 Namespace My.Resources
     Friend Module Resources
-        Friend ReadOnly Property icon_open As Bitmap
-            Get
-                Return New Bitmap(20, 20)
-            End Get
-        End Property
-        Friend ReadOnly Property icon_play As Bitmap
-            Get
-                Return New Bitmap(20, 20)
-            End Get
-        End Property
-        Friend ReadOnly Property icon_pause As Bitmap
-            Get
-                Return New Bitmap(20, 20)
-            End Get
-        End Property
-        Friend ReadOnly Property icon_stop As Bitmap
-            Get
-                Return New Bitmap(20, 20)
-            End Get
-        End Property
-        Friend ReadOnly Property icon_help As Bitmap
-            Get
-                Return New Bitmap(20, 20)
-            End Get
-        End Property
-        Friend ReadOnly Property icon_chip As Bitmap
-            Get
-                Return New Bitmap(20, 20)
-            End Get
-        End Property
-        Friend ReadOnly Property icon_question As Bitmap
-            Get
-                Return New Bitmap(20, 20)
-            End Get
-        End Property
+        Friend ReadOnly icon_open As New Bitmap(20, 20)
+        Friend ReadOnly icon_play As New Bitmap(20, 20)
+        Friend ReadOnly icon_pause As New Bitmap(20, 20)
+        Friend ReadOnly icon_stop As New Bitmap(20, 20)
+        Friend ReadOnly icon_help As New Bitmap(20, 20)
+        Friend ReadOnly icon_chip As New Bitmap(20, 20)
+        Friend ReadOnly icon_question As New Bitmap(20, 20)
     End Module
 End Namespace

@@ -303,6 +303,7 @@ Partial Public Class Form1
             End Try
 
 
+            NESMOD.nes_save_path = Nothing
             If LCase(nes_file_name).EndsWith(".nes") Then
                 ' The last four characters are replaced, so "game.NES" gives "game.jsv"; the LCase
                 ' check makes the extension test case-insensitive.

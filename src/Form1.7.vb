@@ -5,6 +5,11 @@ Partial Public Class Form1
     ''' Frames emulated without being drawn between two drawn ones.
     ''' </summary>
     Public frameskip As Integer = 0
+    ''' <summary>
+    ''' The window was closed during the frame loop: it closes when the loop has ended, since a
+    ''' window closed inside the loop's DoEvents leaves Mono's message loop waiting for ever.
+    ''' </summary>
+    Private close_after_loop As Boolean = False
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' Liste des fichiers récents: un chemin par ligne
@@ -24,6 +29,10 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        If NES_CPU_State <> CPUState.Stopped Then
+            e.Cancel = True
+            close_after_loop = True
+        End If
         StopEmulation()
         Try
             System.IO.File.WriteAllLines(Application.StartupPath & "\j_recent.ini", recent_files_array)
@@ -76,7 +85,6 @@ Partial Public Class Form1
         mnuHalt.Enabled = running
         mnuHardReset.Enabled = running
         mnuSoftReset.Enabled = running
-        mnuScreenshot.Enabled = running
     End Sub
 
     ''' <summary>
@@ -84,10 +92,11 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub mnuDemarrer_Click(sender As Object, e As EventArgs) Handles mnuDemarrer.Click, tlbRun.Click
         mnuHardReset_Click(sender, e)
-        ' The game finds at $6000 what its .jsv held.
-        If NESROMInfo.UsesSRAM Then Array.Copy(nes_save_ram, 0, nes_ram, &H6000, Math.Min(nes_save_ram.Length, &H2000))
+        ' The game finds at $6000 what its .jsv held; without one, a trainer at $7000 stays.
+        If NESROMInfo.UsesSRAM AndAlso System.IO.File.Exists(nes_save_path) Then Array.Copy(nes_save_ram, 0, nes_ram, &H6000, Math.Min(nes_save_ram.Length, &H2000))
         NES_CPU_State = CPUState.Running
         UpdateEmulationMenus()
+        mnuScreenshot.Enabled = True
         labStatus.Text = "Émulation en cours."
 
         Dim clock As Stopwatch = Stopwatch.StartNew()
@@ -108,6 +117,7 @@ Partial Public Class Form1
             End If
             Application.DoEvents()
         Loop
+        If close_after_loop Then Me.Close()
     End Sub
 
     Private Sub RunOneFrame(draw As Boolean)
@@ -126,7 +136,7 @@ Partial Public Class Form1
     ''' Ends the frame loop; a game that ran writes its save RAM back to its .jsv.
     ''' </summary>
     Private Sub StopEmulation()
-        If NES_CPU_State <> CPUState.Stopped And NESROMInfo.UsesSRAM Then
+        If NES_CPU_State <> CPUState.Stopped And NESROMInfo.UsesSRAM And nes_save_path <> Nothing Then
             nes_save_ram = New Byte(&H1FFF) {}
             Array.Copy(nes_ram, &H6000, nes_save_ram, 0, &H2000)
             Try

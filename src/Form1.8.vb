@@ -119,6 +119,8 @@ Partial Public Class Form1
 
         Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None
         Me.WindowState = Windows.Forms.FormWindowState.Maximized
+        ' Without a window manager, Maximized alone leaves the window as it was.
+        Me.Bounds = Screen.FromControl(Me).Bounds
         Me.TopMost = True
         MenuStrip1.Hide()
         ToolStrip1.Hide()

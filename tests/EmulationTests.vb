@@ -22,6 +22,21 @@ Public Class EmulationTests
     End Sub
 
     <Fact>
+    Public Sub ClosingTheWindowEndsTheLoop()
+        Dim state As NESMOD.CPUState
+        Using f As New TestForm()
+            f.Show()
+            f.LoadROM(WriteRom("4C 00 C0"))
+            RunFor(f, 100, Sub()
+                               f.mnuQuitter.PerformClick()
+                               state = NESMOD.NES_CPU_State
+                           End Sub)
+            Assert.Equal(NESMOD.CPUState.Stopped, state)
+            Assert.True(f.IsDisposed)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PauseStepAndResets()
         ' LDA #$80 / STA $2000 / loop: INC $0301 / JMP loop; NMI at $C00B: INC $0310 / RTI
         Dim path As String = WriteRom("A9 80 8D 00 20 EE 01 03 4C 05 C0 EE 10 03 40", nmi:=&HC00B)

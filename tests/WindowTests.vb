@@ -71,13 +71,13 @@ Public Class WindowTests
         Dim names As New List(Of String)
         Using f As New TestForm()
             f.LoadROM(WriteRom("4C 00 C0"))
+            Assert.False(f.mnuScreenshot.Enabled)
             RunFor(f, 100, Sub()
                                f.mnuScreenshot.PerformClick()
                                names.Add(f.labStatus.Text)
                                f.mnuScreenshot.PerformClick()
                                names.Add(f.labStatus.Text)
                            End Sub)
-            Assert.False(f.mnuScreenshot.Enabled)
         End Using
         Dim files = names.Select(Function(text) IO.Path.Combine(Application.StartupPath, text.Substring(text.IndexOf("capture")))).ToList()
         Try

@@ -303,6 +303,7 @@ Partial Public Class Form1
             End Try
 
 
+            ' The save path is only ever this ROM's, never the one loaded before.
             NESMOD.nes_save_path = Nothing
             If LCase(nes_file_name).EndsWith(".nes") Then
                 ' The last four characters are replaced, so "game.NES" gives "game.jsv"; the LCase

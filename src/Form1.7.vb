@@ -34,6 +34,8 @@ Partial Public Class Form1
             close_after_loop = True
         End If
         StopEmulation()
+        ' A close put off until the loop ends writes the list then.
+        If e.Cancel Then Exit Sub
         Try
             System.IO.File.WriteAllLines(Application.StartupPath & "\j_recent.ini", recent_files_array)
         Catch ex As Exception

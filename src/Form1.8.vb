@@ -109,13 +109,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub mnuFullscreen_Click(sender As Object, e As EventArgs) Handles mnuFullscreen.Click
-        X1ToolStripMenuItem.Checked = False
-        X2ToolStripMenuItem.Checked = False
-        X3ToolStripMenuItem.Checked = False
-        X4ToolStripMenuItem.Checked = False
-        X8menusize.Checked = False
-        X16mnusize.Checked = False
-        mnuFullscreen.Checked = True
+        For Each item As ToolStripMenuItem In mnuRenderSize.DropDownItems.OfType(Of ToolStripMenuItem)()
+            item.Checked = item Is mnuFullscreen
+        Next
 
         Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None
         Me.WindowState = Windows.Forms.FormWindowState.Maximized

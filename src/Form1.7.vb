@@ -109,8 +109,9 @@ Partial Public Class Form1
                 skipped += 1
                 RunOneFrame(skipped > frameskip)
                 If skipped > frameskip Then skipped = 0
-                ' About 60 frames a second, without catching up more than a few frames late.
-                next_frame = Math.Max(next_frame + 1000 / 60, clock.Elapsed.TotalMilliseconds - 50)
+                ' About 60 frames a second while the limiter is on, counted from when it was ticked,
+                ' without catching up more than a few frames late.
+                next_frame = If(mnuFPSlimit.Checked, Math.Max(next_frame + 1000 / 60, clock.Elapsed.TotalMilliseconds - 50), clock.Elapsed.TotalMilliseconds)
                 Do While mnuFPSlimit.Checked And clock.Elapsed.TotalMilliseconds < next_frame
                     Threading.Thread.Sleep(1)
                 Loop

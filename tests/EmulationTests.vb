@@ -37,6 +37,28 @@ Public Class EmulationTests
     End Sub
 
     <Fact>
+    Public Sub LimiterSwitchedBackOnKeepsDrawing()
+        Dim drawn As Integer
+        Using f As New TestForm()
+            f.Show()
+            f.LoadROM(WriteRom("4C 00 C0"))
+            f.mnuFPSlimit.PerformClick()
+            Using switch As New Timer With {.Interval = 2000}
+                AddHandler switch.Tick, Sub()
+                                            switch.Stop()
+                                            f.timFPS.Stop()
+                                            f.PPU_FPS = 0
+                                            f.mnuFPSlimit.PerformClick()
+                                        End Sub
+                switch.Start()
+                RunFor(f, 3000, Sub() drawn = f.PPU_FPS)
+            End Using
+            Assert.True(f.mnuFPSlimit.Checked)
+            Assert.True(drawn > 1, drawn & " frames drawn in the second after the limiter came back on")
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PauseStepAndResets()
         ' LDA #$80 / STA $2000 / loop: INC $0301 / JMP loop; NMI at $C00B: INC $0310 / RTI
         Dim path As String = WriteRom("A9 80 8D 00 20 EE 01 03 4C 05 C0 EE 10 03 40", nmi:=&HC00B)

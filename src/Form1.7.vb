@@ -112,7 +112,7 @@ Partial Public Class Form1
                 ' About 60 frames a second while the limiter is on, counted from when it was ticked,
                 ' without catching up more than a few frames late.
                 next_frame = If(mnuFPSlimit.Checked, Math.Max(next_frame + 1000 / 60, clock.Elapsed.TotalMilliseconds - 50), clock.Elapsed.TotalMilliseconds)
-                Do While mnuFPSlimit.Checked And clock.Elapsed.TotalMilliseconds < next_frame
+                Do While clock.Elapsed.TotalMilliseconds < next_frame
                     Threading.Thread.Sleep(1)
                 Loop
             Else

@@ -136,10 +136,10 @@ Partial Public Class Form1
             Exit Sub
         End Try
 
-        ' The first four bytes must be the iNES signature "NES" followed by &H1A. Or evaluates
-        ' every test, so a file shorter than four bytes raises an exception here rather than being
-        ' reported as an invalid header.
-        If NESMOD.nes_file(0) <> &H4E Or NESMOD.nes_file(1) <> &H45 Or NESMOD.nes_file(2) <> &H53 Or NESMOD.nes_file(3) <> &H1A Then
+        ' The first four bytes of the 16-byte header must be the iNES signature "NES" followed by
+        ' &H1A, and the header must declare a PRG bank. OrElse stops at the first failed test, so a
+        ' file shorter than the header is reported as an invalid header.
+        If NESMOD.nes_file.Length < 16 OrElse NESMOD.nes_file(0) <> &H4E OrElse NESMOD.nes_file(1) <> &H45 OrElse NESMOD.nes_file(2) <> &H53 OrElse NESMOD.nes_file(3) <> &H1A OrElse NESMOD.nes_file(4) = 0 Then
             Me.labStatus.Text = "Entête de fichier invalide."
             MsgBox("Entête de fichier invalide. Veuillez sélectionner une ROM au format iNES pour pouvoir commencer l'émulation.", MsgBoxStyle.Critical, "Erreur")
             Exit Sub
@@ -147,9 +147,9 @@ Partial Public Class Form1
             NESROMInfo.PRG_Banks = NESMOD.nes_file(4)
             NESROMInfo.CHR_Banks = NESMOD.nes_file(5)
 
-            ' The top four bits of byte 6 become the mapper number, so &H41 gives 4. Byte 7 is
-            ' then added unmasked.
-            NESROMInfo.Mapper = ((NESMOD.nes_file(6) And &HF0) \ 16) + NESMOD.nes_file(7)
+            ' The top four bits of byte 6 become the low nibble of the mapper number, so &H41 gives
+            ' 4; the top four bits of byte 7 are its high nibble, and its flag bits are left out.
+            NESROMInfo.Mapper = ((NESMOD.nes_file(6) And &HF0) \ 16) + (NESMOD.nes_file(7) And &HF0)
 
             ' An image with one CHR bank and one or two PRG banks is always treated as mapper 0,
             ' whatever its header says.
@@ -160,6 +160,13 @@ Partial Public Class Form1
             ' index 0.
             If NESROMInfo.Mapper > 0 Then
                 MsgBox("Mapper #" & NESROMInfo.Mapper.ToString & " non-supporté.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Erreur de chargement")
+                Exit Sub
+            End If
+
+            ' The file must hold all that its header declares: the trainer, the PRG and CHR banks.
+            If NESMOD.nes_file.Length < 16 + (NESMOD.nes_file(6) And &H4) * 128 + NESROMInfo.PRG_Banks * &H4000 + NESROMInfo.CHR_Banks * &H2000 Then
+                Me.labStatus.Text = "Fichier ROM incomplet."
+                MsgBox("Le fichier '" & nes_file_name & "' est plus court que ce qu'annonce son entête.", MsgBoxStyle.Critical, "Erreur")
                 Exit Sub
             End If
 
@@ -224,7 +231,6 @@ Partial Public Class Form1
             skipped = 16
 
             If NESROMInfo.Trainer Then
-                'clip: possible 512 exception
                 For i As Integer = 0 To &H1FF
                     NESMOD.nes_trainer(i) = NESMOD.nes_file(skipped + i)
                     ' The trainer is also placed at $7000-$71FF of emulated memory.

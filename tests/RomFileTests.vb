@@ -37,6 +37,18 @@ Public Class RomFileTests
         IO.File.WriteAllBytes(bad, image)
         ' Mapper 4 with two CHR banks, which LoadROM does not take for mapper 0.
         Dim mapper4 As String = WriteRom("EA", flags6:=&H40, chr:=New Byte(&H3FFF) {})
+        Dim short_file As String = WriteRom("EA")
+        IO.File.WriteAllBytes(short_file, {&H4E, &H45})
+        Dim no_prg As String = WriteRom("EA")
+        IO.File.WriteAllBytes(no_prg, Bytes("4E 45 53 1A 00 00 00 00 00 00 00 00 00 00 00 00"))
+        ' The header declares one CHR bank that the file does not hold.
+        Dim truncated As String = WriteRom("EA", chr:=New Byte(&H1FFF) {})
+        IO.File.WriteAllBytes(truncated, IO.File.ReadAllBytes(truncated).Take(16 + &H4000).ToArray())
+        ' Byte 7 with only its flag bits set (NES 2.0) is still mapper 0.
+        Dim flags7 As String = WriteRom("EA", chr:=New Byte(&H3FFF) {})
+        image = IO.File.ReadAllBytes(flags7)
+        image(7) = &HB
+        IO.File.WriteAllBytes(flags7, image)
 
         Using f As New TestForm()
             Dim shown As List(Of String) = Answering(Sub() f.LoadROM(bad))
@@ -44,7 +56,16 @@ Public Class RomFileTests
             Assert.Equal("Entête de fichier invalide.", f.labStatus.Text)
             shown = Answering(Sub() f.LoadROM(mapper4))
             Assert.Equal({"Erreur de chargement|Mapper #4 non-supporté."}, shown)
+            For Each bad_header As String In {short_file, no_prg}
+                shown = Answering(Sub() f.LoadROM(bad_header))
+                Assert.StartsWith("Erreur|Entête de fichier invalide.", shown.Single())
+            Next
+            shown = Answering(Sub() f.LoadROM(truncated))
+            Assert.Equal({"Erreur|Le fichier '" & truncated & "' est plus court que ce qu'annonce son entête."}, shown)
+            Assert.Equal("Fichier ROM incomplet.", f.labStatus.Text)
             Assert.False(f.mnuEmulation.Enabled Or f.mnuInfoROM.Enabled)
+            Assert.Empty(Answering(Sub() f.LoadROM(flags7)))
+            Assert.Equal("ROM chargée avec succès (Mapper #0, NROM).", f.labStatus.Text)
         End Using
     End Sub
 

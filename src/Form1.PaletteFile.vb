@@ -6,7 +6,7 @@ Partial Public Class Form1
     ''' Overwrites all 64 palette entries. Any entry left out would keep the colour from the
     ''' previously chosen palette.
     ''' </summary>
-    Private Sub ToolStripMenuItem14_Click(sender As Object, e As EventArgs) Handles mnuPalOceanic.Click
+    Private Sub mnuPalOceanic_Click(sender As Object, e As EventArgs) Handles mnuPalOceanic.Click
         ' Définit comme palette de couleurs la palette Oceanic.
         nes_palette(0) = Color.FromArgb(81, 122, 232)
         nes_palette(1) = Color.FromArgb(0, 2, 255)
@@ -89,7 +89,7 @@ Partial Public Class Form1
     ''' Same structure as the other built-in palettes: set all 64 entries, move the menu check, then
     ''' repaint.
     ''' </summary>
-    Private Sub ToolStripMenuItem12_Click(sender As Object, e As EventArgs) Handles mnuPalFCEUX.Click
+    Private Sub mnuPalFCEUX_Click(sender As Object, e As EventArgs) Handles mnuPalFCEUX.Click
         ' FCEUX PAL
         nes_palette(0) = Color.FromArgb(116, 116, 116)
         nes_palette(1) = Color.FromArgb(36, 24, 140)
@@ -218,7 +218,7 @@ Partial Public Class Form1
     ''' Sets all 64 entries; entries 13–15, 29–31, 46–47 and 62–63 are black here, as in the other
     ''' built-in sets.
     ''' </summary>
-    Private Sub ToolStripMenuItem11_Click(sender As Object, e As EventArgs) Handles mnuPalWavebeam.Click
+    Private Sub mnuPalWavebeam_Click(sender As Object, e As EventArgs) Handles mnuPalWavebeam.Click
         ' WaveBeam
         nes_palette(0) = Color.FromArgb(107, 107, 107)
         nes_palette(1) = Color.FromArgb(0, 27, 135)

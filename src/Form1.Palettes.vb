@@ -175,7 +175,7 @@ Partial Public Class Form1
     ''' preset survives. Entries 13 to 15, 29 to 31, 46, 47, 62 and 63 are pure black, and 45 and 61
     ''' are greys.
     ''' </summary>
-    Private Sub ToolStripMenuItem10_Click(sender As Object, e As EventArgs) Handles mnuPalAccurate.Click
+    Private Sub mnuPalAccurate_Click(sender As Object, e As EventArgs) Handles mnuPalAccurate.Click
         nes_palette(0) = Color.FromArgb(110, 110, 110)
         nes_palette(1) = Color.FromArgb(0, 10, 176)
         nes_palette(2) = Color.FromArgb(24, 0, 154)
@@ -252,7 +252,7 @@ Partial Public Class Form1
     ''' gives a two-tone picture. The light entries are 4, 16, 18 to 22, 28, 32 to 44 and 48 to 61,
     ''' and all others are dark, so any index not in that list renders dark.
     ''' </summary>
-    Private Sub ToolStripMenuItem13_Click(sender As Object, e As EventArgs) Handles mnuPalMonochrome.Click
+    Private Sub mnuPalMonochrome_Click(sender As Object, e As EventArgs) Handles mnuPalMonochrome.Click
         nes_palette(0) = Color.FromArgb(8, 8, 8)
         nes_palette(1) = Color.FromArgb(8, 8, 8)
         nes_palette(2) = Color.FromArgb(8, 8, 8)

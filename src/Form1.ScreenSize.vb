@@ -1,7 +1,7 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub X8menusize_Click(sender As Object, e As EventArgs) Handles X8menusize.Click, X1ToolStripMenuItem.Click, X2ToolStripMenuItem.Click, X3ToolStripMenuItem.Click, X4ToolStripMenuItem.Click
+    Private Sub SizeItem_Click(sender As Object, e As EventArgs) Handles X8menusize.Click, X1ToolStripMenuItem.Click, X2ToolStripMenuItem.Click, X3ToolStripMenuItem.Click, X4ToolStripMenuItem.Click
         ' The factor is the number after "× " in the clicked item's caption: "× 8 (4K)" gives 8.
         size_factor = Val(Mid(sender.Text, 3))
 
@@ -169,7 +169,7 @@ Partial Public Class Form1
         p.Refresh()
     End Sub
 
-    Private Sub ToolStripMenuItem8_Click_1(sender As Object, e As EventArgs) Handles mnuPalFeverdream.Click
+    Private Sub mnuPalFeverdream_Click(sender As Object, e As EventArgs) Handles mnuPalFeverdream.Click
         ' All 64 entries, &H0 to &H3F, are overwritten, so nothing from the previous palette
         ' survives; indices must stay within 0 to 63.
         NESMOD.nes_palette(&H0) = Color.FromArgb(160, 157, 157)

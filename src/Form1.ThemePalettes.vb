@@ -2,12 +2,12 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Handles binds this to the Sleepy Night entry; the method name plays no part. Each preset
+    ''' Handles binds this to the Sleepy Night entry. Each preset
     ''' handler rewrites all 64 entries of nes_palette, indices 0 to 63, so no colour from the
     ''' previous preset survives. Dropping an assignment would leave that index with whatever the
     ''' last preset set.
     ''' </summary>
-    Private Sub ToolStripMenuItem4_Click_2(sender As Object, e As EventArgs) Handles mnuPalSleepyNight.Click
+    Private Sub mnuPalSleepyNight_Click(sender As Object, e As EventArgs) Handles mnuPalSleepyNight.Click
         ' Sleepy Night
         nes_palette(0) = Color.FromArgb(156, 157, 227)
         ' Three-argument FromArgb gives alpha 255, so every entry is opaque. Each component must
@@ -95,7 +95,7 @@ Partial Public Class Form1
     ''' Same steps as the Sleepy Night handler, bound to the Hot Dog entry by Handles. All 64
     ''' entries are rewritten.
     ''' </summary>
-    Private Sub ToolStripMenuItem8_Click(sender As Object, e As EventArgs) Handles mnuPalHotDog.Click
+    Private Sub mnuPalHotDog_Click(sender As Object, e As EventArgs) Handles mnuPalHotDog.Click
         ' HotDog Stand
         nes_palette(0) = Color.FromArgb(210, 143, 49)
         nes_palette(1) = Color.FromArgb(14, 31, 51)
@@ -175,7 +175,7 @@ Partial Public Class Form1
     ''' dark entries at 13–15, 29–31, 46–47 and 62–63 are not all one colour, unlike the other three
     ''' presets.
     ''' </summary>
-    Private Sub ToolStripMenuItem4_Click_3(sender As Object, e As EventArgs) Handles mnuPalKorn.Click
+    Private Sub mnuPalKorn_Click(sender As Object, e As EventArgs) Handles mnuPalKorn.Click
         ' Korn
         '00-07
         nes_palette(0) = Color.FromArgb(128, 128, 128)
@@ -277,7 +277,7 @@ Partial Public Class Form1
     ''' Bound to the Marion entry by Handles; it rewrites all 64 entries like the other presets.
     ''' Entry 61 repeats entry 0 here.
     ''' </summary>
-    Private Sub ToolStripMenuItem4_Click_4(sender As Object, e As EventArgs) Handles mnuPalMarion.Click
+    Private Sub mnuPalMarion_Click(sender As Object, e As EventArgs) Handles mnuPalMarion.Click
         ' Marion
         nes_palette(0) = Color.FromArgb(172, 145, 124)
         nes_palette(1) = Color.FromArgb(37, 40, 55)

@@ -71,8 +71,8 @@ Partial Class Form1
         mnuFPScounter = New ToolStripMenuItem()
         mnuFPSlimit = New ToolStripMenuItem()
         mnuNESpalette = New ToolStripMenuItem()
-        ToolStripMenuItem4 = New ToolStripMenuItem()
-        ToolStripMenuItem5 = New ToolStripMenuItem()
+        mnuShowPalette = New ToolStripMenuItem()
+        mnuSmoothRender = New ToolStripMenuItem()
         mnuSpoofNESpalette = New ToolStripMenuItem()
         ToolStripMenuItem9 = New ToolStripSeparator()
         mnuDebug = New ToolStripMenuItem()
@@ -208,7 +208,7 @@ Partial Class Form1
         mnuNextframe.Size = New Size(166, 26)
         mnuNextframe.Text = "Ne&xt frame"
         ' mnuOptions
-        mnuOptions.DropDownItems.AddRange(New ToolStripItem() {mnuRenderSize, mnuAffichage, mnuFrameskip, mnuPaletteManager, ToolStripMenuItem3, mnuScreenshot, mnuFPScounter, mnuFPSlimit, mnuNESpalette, ToolStripMenuItem4, ToolStripMenuItem5, mnuSpoofNESpalette, ToolStripMenuItem9, mnuDebug, mnuJamCPU, mnuNESkeys, mnuAudio, ToolStripSeparator6, mnuDisplayToolbar, AllerAuDossierToolStripMenuItem})
+        mnuOptions.DropDownItems.AddRange(New ToolStripItem() {mnuRenderSize, mnuAffichage, mnuFrameskip, mnuPaletteManager, ToolStripMenuItem3, mnuScreenshot, mnuFPScounter, mnuFPSlimit, mnuNESpalette, mnuShowPalette, mnuSmoothRender, mnuSpoofNESpalette, ToolStripMenuItem9, mnuDebug, mnuJamCPU, mnuNESkeys, mnuAudio, ToolStripSeparator6, mnuDisplayToolbar, AllerAuDossierToolStripMenuItem})
         mnuOptions.Name = "mnuOptions"
         mnuOptions.Size = New Size(75, 24)
         mnuOptions.Text = "&Options"
@@ -401,15 +401,15 @@ Partial Class Form1
         mnuNESpalette.Name = "mnuNESpalette"
         mnuNESpalette.Size = New Size(226, 26)
         mnuNESpalette.Text = "Affi&cher palette PPU"
-        ' ToolStripMenuItem4
-        ToolStripMenuItem4.Name = "ToolStripMenuItem4"
-        ToolStripMenuItem4.Size = New Size(226, 26)
-        ToolStripMenuItem4.Text = "Aff&icher palette NES"
-        ' ToolStripMenuItem5
-        ToolStripMenuItem5.Name = "ToolStripMenuItem5"
-        ToolStripMenuItem5.Size = New Size(226, 26)
-        ToolStripMenuItem5.Text = "Adouc&ir rendu"
-        ToolStripMenuItem5.Visible = False
+        ' mnuShowPalette
+        mnuShowPalette.Name = "mnuShowPalette"
+        mnuShowPalette.Size = New Size(226, 26)
+        mnuShowPalette.Text = "Aff&icher palette NES"
+        ' mnuSmoothRender
+        mnuSmoothRender.Name = "mnuSmoothRender"
+        mnuSmoothRender.Size = New Size(226, 26)
+        mnuSmoothRender.Text = "Adouc&ir rendu"
+        mnuSmoothRender.Visible = False
         ' mnuSpoofNESpalette
         mnuSpoofNESpalette.Name = "mnuSpoofNESpalette"
         mnuSpoofNESpalette.Size = New Size(226, 26)

@@ -77,11 +77,11 @@ Partial Public Class Form1
         p.Refresh()
     End Sub
 
-    Private Sub ToolStripMenuItem4_Click_5(sender As Object, e As EventArgs) Handles ToolStripMenuItem4.Click
+    Private Sub mnuShowPalette_Click(sender As Object, e As EventArgs) Handles mnuShowPalette.Click
         ' The menu check mark mirrors this flag; Refresh repaints at once so the change shows even
         ' without a new frame.
         show_palette = Not show_palette
-        ToolStripMenuItem4.Checked = show_palette
+        mnuShowPalette.Checked = show_palette
         p.Refresh()
     End Sub
 

@@ -27,7 +27,7 @@ Partial Class Form1
     Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
     Friend WithEvents vide1 As ToolStripMenuItem
     Friend WithEvents tlbAboutProgram As ToolStripButton
-    Friend WithEvents ToolStripMenuItem5 As ToolStripMenuItem
+    Friend WithEvents mnuSmoothRender As ToolStripMenuItem
     Friend WithEvents mnuSprPriority As ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
     Friend WithEvents ToolStripSeparator6 As ToolStripSeparator

@@ -31,7 +31,7 @@ Partial Public Class Form1
     Friend WithEvents mnuPalMarion As ToolStripMenuItem
     Friend WithEvents X8menusize As ToolStripMenuItem
     Friend WithEvents X16mnusize As ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem4 As ToolStripMenuItem
+    Friend WithEvents mnuShowPalette As ToolStripMenuItem
     Friend WithEvents mnuPalMonovektor As ToolStripMenuItem
     Friend WithEvents mnuPalFeverdream As ToolStripMenuItem
 

@@ -39,8 +39,8 @@ Partial Class frmKeys
         txtArrowDown = New TextBox()
         txtArrowUp = New TextBox()
         txtArrowRight = New TextBox()
-        Button1 = New Button()
-        Button2 = New Button()
+        btnOK = New Button()
+        btnAnnuler = New Button()
         SuspendLayout()
         ' 
         ' Label1
@@ -220,31 +220,31 @@ Partial Class frmKeys
         txtArrowRight.TabIndex = 2
         txtArrowRight.TextAlign = HorizontalAlignment.Center
         ' 
-        ' Button1
+        ' btnOK
         ' 
-        Button1.Location = New Point(113, 302)
-        Button1.Name = "Button1"
-        Button1.Size = New Size(108, 33)
-        Button1.TabIndex = 3
-        Button1.Text = "&OK"
-        Button1.UseVisualStyleBackColor = True
+        btnOK.Location = New Point(113, 302)
+        btnOK.Name = "btnOK"
+        btnOK.Size = New Size(108, 33)
+        btnOK.TabIndex = 3
+        btnOK.Text = "&OK"
+        btnOK.UseVisualStyleBackColor = True
         ' 
-        ' Button2
+        ' btnAnnuler
         ' 
-        Button2.Location = New Point(227, 302)
-        Button2.Name = "Button2"
-        Button2.Size = New Size(108, 33)
-        Button2.TabIndex = 3
-        Button2.Text = "&Annuler"
-        Button2.UseVisualStyleBackColor = True
+        btnAnnuler.Location = New Point(227, 302)
+        btnAnnuler.Name = "btnAnnuler"
+        btnAnnuler.Size = New Size(108, 33)
+        btnAnnuler.TabIndex = 3
+        btnAnnuler.Text = "&Annuler"
+        btnAnnuler.UseVisualStyleBackColor = True
         ' 
         ' frmKeys
         ' 
         AutoScaleDimensions = New SizeF(8F, 20F)
         AutoScaleMode = AutoScaleMode.Font
         ClientSize = New Size(449, 367)
-        Controls.Add(Button2)
-        Controls.Add(Button1)
+        Controls.Add(btnAnnuler)
+        Controls.Add(btnOK)
         Controls.Add(txtStart)
         Controls.Add(txtSelect)
         Controls.Add(txtBtnB)
@@ -291,6 +291,6 @@ Partial Class frmKeys
     Friend WithEvents txtArrowDown As TextBox
     Friend WithEvents txtArrowUp As TextBox
     Friend WithEvents txtArrowRight As TextBox
-    Friend WithEvents Button1 As Button
-    Friend WithEvents Button2 As Button
+    Friend WithEvents btnOK As Button
+    Friend WithEvents btnAnnuler As Button
 End Class

@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class frmKeys
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+    Private Sub btnAnnuler_Click(sender As Object, e As EventArgs) Handles btnAnnuler.Click
         '-- Annuler
         Me.Close()
     End Sub
@@ -55,7 +55,7 @@ Public Class frmKeys
         txtArrowDown.Text = nes_key_ArrowDown
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+    Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
         '-- Assigner les nouvelles touches
         nes_key_A = IIf(IsNumeric(txtBtnA.Text), CInt(txtBtnA.Text), Keys.X)
         nes_key_B = IIf(IsNumeric(txtBtnB.Text), CInt(txtBtnB.Text), Keys.W)

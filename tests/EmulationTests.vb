@@ -108,7 +108,7 @@ Public Class EmulationTests
                 AddHandler t.Tick, Sub()
                                        For Each keys As frmKeys In Application.OpenForms.OfType(Of frmKeys)().ToList()
                                            keys.txtBtnA.Text = CStr(Windows.Forms.Keys.A)
-                                           keys.Button1.PerformClick()
+                                           keys.btnOK.PerformClick()
                                        Next
                                    End Sub
                 t.Start()

@@ -194,9 +194,9 @@ Public Class PpuTests
             f.mnuPalMonochrome.Checked = False
             Assert.Equal(nes_palette(&H16), ShownColour(f, 10, 10))
             ' Colour 9 is cell (1, 1) of the 8×8 grid; palette RAM entry 1 is the strip's second cell.
-            f.ToolStripMenuItem4.PerformClick()
+            f.mnuShowPalette.PerformClick()
             Assert.Equal(nes_palette(9), ShownColour(f, 48, 45))
-            f.ToolStripMenuItem4.PerformClick()
+            f.mnuShowPalette.PerformClick()
             f.mnuNESpalette.PerformClick()
             Assert.Equal(nes_palette(&H16), ShownColour(f, 12, 239))
             f.mnuNESpalette.PerformClick()

@@ -272,9 +272,7 @@ Partial Public Class Form1
         nes_palette(49) = Color.FromArgb(190, 225, 255)
         nes_palette(50) = Color.FromArgb(212, 212, 255)
         nes_palette(51) = Color.FromArgb(227, 202, 255)
-        ' defSizeH is 240, so this red component is 240; changing that constant also changes this
-        ' colour.
-        nes_palette(52) = Color.FromArgb(defSizeH, 201, 255)
+        nes_palette(52) = Color.FromArgb(240, 201, 255)
         nes_palette(53) = Color.FromArgb(255, 198, 227)
         nes_palette(54) = Color.FromArgb(255, 206, 201)
         nes_palette(55) = Color.FromArgb(244, 220, 175)

@@ -1,6 +1,4 @@
 Imports NESEMU.NESMOD
-Imports NESEMU.Form1
-Imports System.Threading.Thread
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form

@@ -163,7 +163,7 @@ Partial Public Class Form1
         p.Refresh()
     End Sub
 
-    Private Sub ChargerToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles mnuPalLoader.Click
+    Private Sub mnuPalLoader_Click(sender As Object, e As EventArgs) Handles mnuPalLoader.Click
         ' The return value is ignored; loading happens in the FileOk handler, which a cancelled
         ' dialog never reaches.
         openpal1.ShowDialog()

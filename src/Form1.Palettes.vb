@@ -4,7 +4,7 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     'Palette
-    Private Sub JadeNESancienneToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles mnuPalLegacyJade.Click
+    Private Sub mnuPalLegacyJade_Click(sender As Object, e As EventArgs) Handles mnuPalLegacyJade.Click
         ' Legacy preset. All 64 entries, 0 to 63, are written because nothing clears the table
         ' first, so an entry left out would keep the colour of the preset chosen before. The
         ' three-argument Color.FromArgb sets alpha to 255 and throws ArgumentException if any
@@ -94,7 +94,7 @@ Partial Public Class Form1
     ''' 5, 30 and 31 are 9, 47 is 13, and 29, 62 and 63 are 17. Entry 46 is mid-grey 128, so a
     ''' picture using those indices looks noticeably different from the legacy and accurate presets.
     ''' </summary>
-    Private Sub MercuryToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles mnuPalMercury.Click
+    Private Sub mnuPalMercury_Click(sender As Object, e As EventArgs) Handles mnuPalMercury.Click
         nes_palette(0) = Color.FromArgb(128, 128, 128)
         nes_palette(1) = Color.FromArgb(0, 0, 187)
         nes_palette(2) = Color.FromArgb(55, 0, 191)

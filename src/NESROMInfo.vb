@@ -1,11 +1,11 @@
 Module NESROMInfo
 
     ''' <summary>
-    ''' Returns the number of 16 Kbtye PRG blocks
+    ''' Returns the number of 16 Kbyte PRG blocks
     ''' </summary>
     Public PRG_Banks As Integer = Nothing
     ''' <summary>
-    ''' Returns the number of 8 Kbtye CHR blocks
+    ''' Returns the number of 8 Kbyte CHR blocks
     ''' </summary>
     Public CHR_Banks As Integer = Nothing
     ''' <summary>
